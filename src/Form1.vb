@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Test form where each button posts one fixed request to the CRM service and shows the raw reply
-''' in RichTextBox1. The URL, credentials and request code are repeated in all five handlers, so a
-''' change must be made in each.
+''' in RichTextBox1. The URL is read from the setting My.Settings.AdvertisingURL; the credentials and
+''' request code are repeated in all five handlers, so a change to them must be made in each.
 ''' </summary>
 Public Class Form1
 
@@ -9,7 +9,7 @@ Public Class Form1
 
         ' Declared As Object, so the calls below are late bound and resolved at run time, which
         ' needs Option Strict Off.
-        Dim AdvertisingURL As Object = "https://webservice.example/crm/WS/proxy/CrmServiceV1.go"
+        Dim AdvertisingURL As Object = My.Settings.AdvertisingURL
         Dim xmlsecurity As Object
         Dim xmldata As Object
         Dim method As Object
@@ -38,7 +38,7 @@ Public Class Form1
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
 
-        Dim AdvertisingURL As Object = "https://webservice.example/crm/WS/proxy/CrmServiceV1.go"
+        Dim AdvertisingURL As Object = My.Settings.AdvertisingURL
         Dim xmlsecurity As Object
         Dim xmldata As Object
         Dim method As Object
@@ -93,7 +93,7 @@ Public Class Form1
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
 
-        Dim AdvertisingURL As Object = "https://webservice.example/crm/WS/proxy/CrmServiceV1.go"
+        Dim AdvertisingURL As Object = My.Settings.AdvertisingURL
         Dim xmlsecurity As Object
         Dim xmldata As Object
         Dim method As Object
@@ -116,7 +116,7 @@ Public Class Form1
 
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
 
-        Dim AdvertisingURL As Object = "https://webservice.example/crm/WS/proxy/CrmServiceV1.go"
+        Dim AdvertisingURL As Object = My.Settings.AdvertisingURL
         Dim xmlsecurity As Object
         Dim xmldata As Object
         Dim method As Object
@@ -139,7 +139,7 @@ Public Class Form1
 
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
 
-        Dim AdvertisingURL As Object = "https://webservice.example/crm/WS/proxy/CrmServiceV1.go"
+        Dim AdvertisingURL As Object = My.Settings.AdvertisingURL
         Dim xmlsecurity As Object
         Dim xmldata As Object
         Dim method As Object

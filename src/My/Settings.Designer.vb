@@ -39,6 +39,15 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://webservice.example/crm/WS/proxy/CrmServiceV1.go")> _
+        Public ReadOnly Property AdvertisingURL() As String
+            Get
+                Return CType(Me("AdvertisingURL"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 
